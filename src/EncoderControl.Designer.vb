@@ -121,7 +121,7 @@ Partial Class EncoderControl
         '
         'colConnected
         '
-        Me.colConnected.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.ColumnHeader
+        Me.colConnected.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.None
         Me.colConnected.HeaderText = "Connected"
         Me.colConnected.Name = "colConnected"
         Me.colConnected.ReadOnly = True
@@ -130,7 +130,7 @@ Partial Class EncoderControl
         '
         'colEnabled
         '
-        Me.colEnabled.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.ColumnHeader
+        Me.colEnabled.AutoSizeMode = System.Windows.Forms.DataGridViewAutoSizeColumnMode.None
         Me.colEnabled.HeaderText = "Enabled"
         Me.colEnabled.Name = "colEnabled"
         Me.colEnabled.ReadOnly = True
