@@ -150,12 +150,16 @@ Public Module Streams
         stream.Write(request, 0, request.Length)
         Dim header As String = ""
         Do Until header.EndsWith(vbCrLf & vbCrLf)
-            header &= ChrW(stream.ReadByte())
+            Dim b As Integer = stream.ReadByte()
+            If b < 0 Then Throw New IOException("The server closed the listener.")
+            header &= ChrW(b)
         Loop
         ReDim audio(1999)
         Dim count As Integer = 0
         Do While count < audio.Length
-            count += stream.Read(audio, count, audio.Length - count)
+            Dim read As Integer = stream.Read(audio, count, audio.Length - count)
+            If read = 0 Then Throw New IOException("The stream ended.")
+            count += read
         Loop
         Return client
     End Function
