@@ -26,7 +26,6 @@ Namespace Un4seen.Bass.Misc
         ''' </summary>
         Private Const BytesPerSecond As Integer = 176400
 
-        Private ReadOnly _channel As Integer
         Private _process As Process
 
         Public EncoderDirectory As String
@@ -34,8 +33,10 @@ Namespace Un4seen.Bass.Misc
         Public OutputFile As String
         Public UseAsyncQueue As Boolean
 
+        ''' <summary>
+        ''' The mixer stand-in gives the same silence for every channel handle.
+        ''' </summary>
         Protected Sub New(ByVal channel As Integer)
-            _channel = channel
         End Sub
 
         Public ReadOnly Property ChannelNumChans As Integer
