@@ -320,8 +320,8 @@ Public Class EncoderControl
 
     ''' <summary>
     ''' Starts or restarts one entry and ignores disabled entries. Any existing BroadCast is first
-    ''' stopped, unhooked and dropped, so calling this on a running encoder reconnects it with the
-    ''' current settings.
+    ''' disconnected, unhooked and dropped, so calling this on a running encoder reconnects it with
+    ''' the current settings.
     ''' </summary>
     Friend Sub StartEncoder(ByVal EncoderID As Integer)
 
@@ -329,7 +329,7 @@ Public Class EncoderControl
 
             If EncoderList.Item(EncoderID).XCast IsNot Nothing Then
                 If EncoderList.Item(EncoderID).XCast.IsConnected = True Then
-                    EncoderList.Item(EncoderID).XCast.StopEncoder()
+                    EncoderList.Item(EncoderID).XCast.Disconnect()
                 End If
                 ' The old BroadCast is unhooked before it is dropped, so its later notifications
                 ' no longer refresh this grid.

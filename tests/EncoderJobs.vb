@@ -226,6 +226,8 @@ Public Class EncoderJobs
                    Assert.False(EncoderList(0).XCast.IsConnected Or Online(0))
                    Raise(Window.dtEncoders, "OnCellContentClick", click)
                    Assert.True(EncoderList(0).XCast.IsConnected And Online(0))
+                   Window.butStartEncoders.PerformClick()
+                   Assert.True(EncoderList(0).XCast.IsConnected)
                End Sub)
     End Sub
 

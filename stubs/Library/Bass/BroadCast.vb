@@ -89,17 +89,17 @@ Namespace Un4seen.Bass.Misc
         End Sub
 
         ''' <summary>
-        ''' Stops the encoder and ends the stream.
+        ''' Stops the encoder only: the connection to the server stays open until Disconnect.
         ''' </summary>
         Public Sub StopEncoder()
             _stopped = True
-            _connected = False
-            _server.Close()
             _server.Encoder.Stop()
         End Sub
 
         Public Function Disconnect() As Boolean
             StopEncoder()
+            _connected = False
+            _server.Close()
             Notify()
             Return True
         End Function
