@@ -49,8 +49,8 @@ Public Class EncoderControl
     ''' </summary>
     Friend Sub LoadEncoders()
         dtEncoders.Rows.Clear()
-        For i = 0 To EncoderList.Count - 1 Step +1
-            dtEncoders.Rows.Add(CStr(i + 1).ToString, EncoderList.Item(i).ToString, "0", My.Resources.offline, My.Resources.offline)
+        For i = 0 To EncoderList.Count - 1
+            dtEncoders.Rows.Add(CStr(i + 1), EncoderList.Item(i).ToString, "0", My.Resources.offline, My.Resources.offline)
         Next
     End Sub
 
@@ -94,7 +94,7 @@ Public Class EncoderControl
     ''' </summary>
     Private Sub butStartEncoders_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butStartEncoders.Click
         Try
-            For i = 0 To EncoderList.Count - 1 Step +1
+            For i = 0 To EncoderList.Count - 1
                 StartEncoder(i)
             Next
         Catch ex As Exception
@@ -108,7 +108,7 @@ Public Class EncoderControl
     ''' </summary>
     Private Sub butStopEncoders_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles butStopEncoders.Click
         Try
-            For i = 0 To EncoderList.Count - 1 Step +1
+            For i = 0 To EncoderList.Count - 1
                 DisconnectEncoder(i)
             Next
         Catch ex As Exception
@@ -217,7 +217,7 @@ Public Class EncoderControl
         If dtEncoders.Rows.Count > 0 Then
             Dim listenerCounter As Integer = 0
             Try
-                For i = 0 To EncoderList.Count - 1 Step +1
+                For i = 0 To EncoderList.Count - 1
                     ' Cell 2 holds the listener count, cell 3 the Connected image and cell 4 the
                     ' Enabled image.
                     If EncoderList.Item(i).IsEnabled = True And EncoderList.Item(i).XCast IsNot Nothing Then
@@ -269,7 +269,6 @@ Public Class EncoderControl
     Friend Sub UpdateTitle(ByVal curentTrack As SongData)
         Dim newTitle As String = Nothing
         With curentTrack
-            Dim audio_type As Integer = curentTrack.SongType
             newTitle = (MyHost.titleMain)
             ' Duration is taken as whole seconds and shown in h:mm:ss form.
             Dim trackDuration As New TimeSpan(0, 0, CInt(curentTrack.Duration))
@@ -289,7 +288,7 @@ Public Class EncoderControl
         End With
 
         Try
-            For i = 0 To EncoderList.Count - 1 Step +1
+            For i = 0 To EncoderList.Count - 1
                 If EncoderList.Item(i).IsEnabled = True _
                     And EncoderList.Item(i).XCast IsNot Nothing Then
                     ' Entries with AutoTitleOn False keep the fixed title set when they were

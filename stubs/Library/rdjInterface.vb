@@ -27,7 +27,6 @@ Namespace rdjInterface
     ''' The track the host plays. Duration is in seconds.
     ''' </summary>
     Public Class SongData
-        Public SongType As Integer
         Public Path As String
         Public Artist As String
         Public Title As String
