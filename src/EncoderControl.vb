@@ -477,12 +477,12 @@ Public Class EncoderControl
 
                 Case "AACplus"
 
-                    Dim _Lame As New EncoderWinampAACplus(MyHost.MainMixerHandle)
-                    _Lame.EncoderDirectory = encLocation
-                    _Lame.InputFile = Nothing
-                    _Lame.OutputFile = Nothing
-                    _Lame.AACPlus_Bitrate = EncoderList.Item(EncoderID).streamBitrate
-                    _Lame.UseAsyncQueue = True
+                    Dim _AACplus As New EncoderWinampAACplus(MyHost.MainMixerHandle)
+                    _AACplus.EncoderDirectory = encLocation
+                    _AACplus.InputFile = Nothing
+                    _AACplus.OutputFile = Nothing
+                    _AACplus.AACPlus_Bitrate = EncoderList.Item(EncoderID).streamBitrate
+                    _AACplus.UseAsyncQueue = True
 
                     Dim _BitrateSetup As Integer
                     ' The stored bitrate is in kbps, but the thresholds below compare bits per
@@ -492,38 +492,38 @@ Public Class EncoderControl
                     ' A two-channel mix gets a stereo mode and any other channel count gets mono.
                     ' At 24000 or below, mono is always set.
                     If _BitrateSetup >= 64000 Then
-                        If _Lame.ChannelNumChans = 2 Then
-                            _Lame.AACPlus_EnableParametricStereo = True
+                        If _AACplus.ChannelNumChans = 2 Then
+                            _AACplus.AACPlus_EnableParametricStereo = True
                         Else
-                            _Lame.AACPlus_Mono = True
+                            _AACplus.AACPlus_Mono = True
                         End If
 
                     End If
 
                     If _BitrateSetup <= 48000 AndAlso _BitrateSetup >= 32000 Then
-                        If _Lame.ChannelNumChans = 2 Then
-                            _Lame.AACPlus_EnableParametricStereo = True
+                        If _AACplus.ChannelNumChans = 2 Then
+                            _AACplus.AACPlus_EnableParametricStereo = True
                         Else
-                            _Lame.AACPlus_Mono = True
+                            _AACplus.AACPlus_Mono = True
                         End If
                     End If
 
                     If _BitrateSetup <= 32000 AndAlso _BitrateSetup >= 24000 Then
-                        If _Lame.ChannelNumChans = 2 Then
-                            _Lame.AACPlus_IndependedStereo = True
+                        If _AACplus.ChannelNumChans = 2 Then
+                            _AACplus.AACPlus_IndependedStereo = True
                         Else
-                            _Lame.AACPlus_Mono = True
+                            _AACplus.AACPlus_Mono = True
                         End If
                     End If
 
                     If _BitrateSetup <= 24000 Then
-                        _Lame.AACPlus_Mono = True
+                        _AACplus.AACPlus_Mono = True
                     End If
 
 
                     Select Case EncoderList.Item(EncoderID).serverType
                         Case 0
-                            Dim sc As New SHOUTcast(_Lame)
+                            Dim sc As New SHOUTcast(_AACplus)
                             sc.ServerAddress = EncoderList.Item(EncoderID).serverIP
                             sc.ServerPort = EncoderList.Item(EncoderID).serverPort
                             sc.Password = EncoderList.Item(EncoderID).serverPass
@@ -552,10 +552,10 @@ Public Class EncoderControl
                             If EncoderList.Item(EncoderID).XCast.AutoConnect Then
                                 dtEncoders.Rows.Item(EncoderID).Cells(3).Value = My.Resources.online
                             End If
-                            _Lame = Nothing
+                            _AACplus = Nothing
                             sc = Nothing
                         Case 1
-                            Dim sc As New SHOUTcast(_Lame, True)
+                            Dim sc As New SHOUTcast(_AACplus, True)
                             sc.ServerAddress = EncoderList.Item(EncoderID).serverIP
                             sc.ServerPort = EncoderList.Item(EncoderID).serverPort
                             sc.Password = EncoderList.Item(EncoderID).serverPass
@@ -585,10 +585,10 @@ Public Class EncoderControl
                             If EncoderList.Item(EncoderID).XCast.AutoConnect Then
                                 dtEncoders.Rows.Item(EncoderID).Cells(3).Value = My.Resources.online
                             End If
-                            _Lame = Nothing
+                            _AACplus = Nothing
                             sc = Nothing
                         Case 2
-                            Dim ic As New ICEcast(_Lame)
+                            Dim ic As New ICEcast(_AACplus)
                             ic.ServerAddress = EncoderList.Item(EncoderID).serverIP
                             ic.ServerPort = EncoderList.Item(EncoderID).serverPort
                             ic.Password = EncoderList.Item(EncoderID).serverPass
@@ -617,22 +617,22 @@ Public Class EncoderControl
                             If EncoderList.Item(EncoderID).XCast.AutoConnect Then
                                 dtEncoders.Rows.Item(EncoderID).Cells(3).Value = My.Resources.online
                             End If
-                            _Lame = Nothing
+                            _AACplus = Nothing
                             ic = Nothing
                     End Select
 
                 Case "Ogg Vorbis"
 
-                    Dim _Lame As New EncoderOGG(MyHost.MainMixerHandle)
-                    _Lame.EncoderDirectory = encLocation
-                    _Lame.InputFile = Nothing
-                    _Lame.OutputFile = Nothing
+                    Dim _OGG As New EncoderOGG(MyHost.MainMixerHandle)
+                    _OGG.EncoderDirectory = encLocation
+                    _OGG.InputFile = Nothing
+                    _OGG.OutputFile = Nothing
                     ' Quality mode is off, so OGG_Bitrate under managed bitrate sets the stream
                     ' rate.
-                    _Lame.OGG_UseQualityMode = False
-                    _Lame.OGG_UseManagedBitrate = True
-                    _Lame.OGG_Bitrate = EncoderList.Item(EncoderID).streamBitrate
-                    _Lame.UseAsyncQueue = True
+                    _OGG.OGG_UseQualityMode = False
+                    _OGG.OGG_UseManagedBitrate = True
+                    _OGG.OGG_Bitrate = EncoderList.Item(EncoderID).streamBitrate
+                    _OGG.UseAsyncQueue = True
 
 
                     ' Ogg is sent only to Icecast. For server types 0 and 1 a message is shown and
@@ -645,7 +645,7 @@ Public Class EncoderControl
                         Case 1
                             MessageBox.Show(Me, "OGG is IceCast only!")
                         Case 2
-                            Dim ic As New ICEcast(_Lame)
+                            Dim ic As New ICEcast(_OGG)
                             ic.ServerAddress = EncoderList.Item(EncoderID).serverIP
                             ic.ServerPort = EncoderList.Item(EncoderID).serverPort
                             ic.Password = EncoderList.Item(EncoderID).serverPass
@@ -674,21 +674,21 @@ Public Class EncoderControl
                             If EncoderList.Item(EncoderID).XCast.AutoConnect Then
                                 dtEncoders.Rows.Item(EncoderID).Cells(3).Value = My.Resources.online
                             End If
-                            _Lame = Nothing
+                            _OGG = Nothing
                             ic = Nothing
                     End Select
 
                 Case "Opus"
 
-                    Dim _Lame As New EncoderOPUS(MyHost.MainMixerHandle)
-                    _Lame.EncoderDirectory = encLocation
-                    _Lame.InputFile = Nothing
-                    _Lame.OutputFile = Nothing
-                    _Lame.OPUS_Bitrate = EncoderList.Item(EncoderID).streamBitrate
-                    _Lame.OPUS_Complexity = 10
-                    _Lame.OPUS_Mode = EncoderOPUS.OPUSMode.Music
-                    _Lame.OPUS_Downmix = EncoderOPUS.OPUSDownmix.Stereo
-                    _Lame.UseAsyncQueue = True
+                    Dim _OPUS As New EncoderOPUS(MyHost.MainMixerHandle)
+                    _OPUS.EncoderDirectory = encLocation
+                    _OPUS.InputFile = Nothing
+                    _OPUS.OutputFile = Nothing
+                    _OPUS.OPUS_Bitrate = EncoderList.Item(EncoderID).streamBitrate
+                    _OPUS.OPUS_Complexity = 10
+                    _OPUS.OPUS_Mode = EncoderOPUS.OPUSMode.Music
+                    _OPUS.OPUS_Downmix = EncoderOPUS.OPUSDownmix.Stereo
+                    _OPUS.UseAsyncQueue = True
 
                     ' Opus follows the same rule as Ogg: only server type 2 builds a BroadCast.
                     Select Case EncoderList.Item(EncoderID).serverType
@@ -698,7 +698,7 @@ Public Class EncoderControl
                         Case 1
                             MessageBox.Show(Me, "Opus is IceCast only!")
                         Case 2
-                            Dim ic As New ICEcast(_Lame)
+                            Dim ic As New ICEcast(_OPUS)
                             ic.ServerAddress = EncoderList.Item(EncoderID).serverIP
                             ic.ServerPort = EncoderList.Item(EncoderID).serverPort
                             ic.Password = EncoderList.Item(EncoderID).serverPass
@@ -727,7 +727,7 @@ Public Class EncoderControl
                             If EncoderList.Item(EncoderID).XCast.AutoConnect Then
                                 dtEncoders.Rows.Item(EncoderID).Cells(3).Value = My.Resources.online
                             End If
-                            _Lame = Nothing
+                            _OPUS = Nothing
                             ic = Nothing
                     End Select
 
