@@ -749,7 +749,7 @@ Public Class EncoderControl
     ''' Closing only hides the window, so the grid, the list state and running broadcasts survive
     ''' and the window can be shown again.
     ''' </summary>
-    Private Sub Config_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
+    Private Sub EncoderControl_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles MyBase.FormClosing
         e.Cancel = True
         Me.Hide()
         Active = False
