@@ -1,9 +1,9 @@
 ''' <summary>
-''' The jobs of the encoder window, each run through the plug-in as the host stand-in starts it,
-''' against Icecast2 and the SHOUTcast stand-in.
+''' What the encoder window does, each case run through the plug-in as the host stand-in
+''' starts it, against Icecast2 and the SHOUTcast stand-in.
 ''' </summary>
 <Collection("Servers")>
-Public Class EncoderJobs
+Public Class EncoderControlTests
     Implements IDisposable
 
     Private ReadOnly _servers As Servers
